@@ -26,9 +26,12 @@ Public Class ConverstXml
         output3IO.Add(BuildChild3(inputXDoc.Root))
         Dim output3XD As XDocument = output3IO
         Dim writer As XmlWriter = XmlWriter.Create("OutputFIleName.xml")
-        output3XD.WriteTo(writer)
-        writer.Flush()
-        writer.Close()
+        Try
+            output3XD.WriteTo(writer)
+            writer.Flush()
+        Finally
+            writer.Close()
+        End Try
     End Sub
 
     Private Function BuildChild1(ByVal element As XElement) As XElement
