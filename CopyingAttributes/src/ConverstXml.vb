@@ -13,21 +13,17 @@ Public Class ConverstXml
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Dim inputXDoc As XDocument = XDocument.Load("InputFileName.xml")
-        Dim output0IO As XDocument = New XDocument(New XDeclaration("1.0", "utf-8", Nothing))
-        output0IO.Add(inputXDoc.Root)
-        Dim output0XD As XDocument = output0IO
-        Dim output1IO As XDocument = New XDocument(New XDeclaration("1.0", "utf-8", Nothing))
-        output1IO.Add(BuildChild1(inputXDoc.Root))
-        Dim output1XD As XDocument = output1IO
-        Dim output2IO As XDocument = New XDocument(New XDeclaration("1.0", "utf-8", Nothing))
-        output2IO.Add(BuildChild2(inputXDoc.Root))
-        Dim output2XD As XDocument = output2IO
-        Dim output3IO As XDocument = New XDocument(New XDeclaration("1.0", "utf-8", Nothing))
-        output3IO.Add(BuildChild3(inputXDoc.Root))
-        Dim output3XD As XDocument = output3IO
+        Dim output0XDoc As XDocument = New XDocument(New XDeclaration("1.0", "utf-8", Nothing))
+        output0XDoc.Add(inputXDoc.Root)
+        Dim output1XDoc As XDocument = New XDocument(New XDeclaration("1.0", "utf-8", Nothing))
+        output1XDoc.Add(BuildChild1(inputXDoc.Root))
+        Dim output2XDoc As XDocument = New XDocument(New XDeclaration("1.0", "utf-8", Nothing))
+        output2XDoc.Add(BuildChild2(inputXDoc.Root))
+        Dim output3XDoc As XDocument = New XDocument(New XDeclaration("1.0", "utf-8", Nothing))
+        output3XDoc.Add(BuildChild3(inputXDoc.Root))
         Dim writer As XmlWriter = XmlWriter.Create("OutputFIleName.xml")
         Try
-            output3XD.WriteTo(writer)
+            output3XDoc.WriteTo(writer)
             writer.Flush()
         Finally
             writer.Close()
@@ -60,13 +56,12 @@ Public Class ConverstXml
         If element.Name = customerName Then
             ' Union puts the lifted address fields after the customer's other children, not where
             ' FullAddress stood. Every FullAddress child is lifted, not only the first one's.
-            Dim chilElements = _
+            Dim childElements = _
                 element.Elements.Where(Function(child) child.Name <> fullAddressName).Union( _
-                element.Elements(XName.Get("FullAddress", "http:CustomersAndOrder")).Elements().Select( _
-                Function(grandchild) grandchild))
+                element.Elements(fullAddressName).Elements())
             Dim constructXElement As XElement = New XElement(element.Name)
             constructXElement.Add(element.Attributes)
-            constructXElement.Add(From child In chilElements
+            constructXElement.Add(From child In childElements
                                   Let elem As XElement = BuildChild3(child)
                                   Select elem)
             ' Text and comments are added after the child elements, so mixed content does not keep
