@@ -16,7 +16,7 @@ Public Class Form1
         ' An empty selection or a non-token item gives Nothing, and nothing runs.
         token = TryCast(calculationComboBox.SelectedItem, AddInToken)
 
-        If (token Is Nothing = False) Then
+        If token IsNot Nothing Then
             Run(token.Name)
         End If
 
