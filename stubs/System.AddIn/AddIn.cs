@@ -88,7 +88,7 @@ namespace System.AddIn.Hosting
         /// <summary>
         /// Scans the segment folders under the root and keeps each pipeline found: host-side
         /// adapter, contract, add-in-side adapter, add-in view and add-in. Returns a warning for
-        /// each assembly or adapter that connects to nothing.
+        /// each assembly that fails to load.
         /// </summary>
         public static string[] Update(string pipelineRootFolderPath)
         {
@@ -120,12 +120,6 @@ namespace System.AddIn.Hosting
                           where view != null
                           from addIn in types.Where(type => type.IsDefined(typeof(AddInAttribute), false) && view.IsAssignableFrom(type))
                           select new AddInToken(hostConstructor, contract, view, addInAdapter, addIn)).ToList();
-
-            var connected = new HashSet<Type>(tokens.SelectMany(token => token.Segments));
-            warnings.AddRange(assemblies.Where(assembly => !assembly.GetExportedTypes().Any(connected.Contains))
-                .Select(assembly => assembly.Location + " connects to nothing"));
-            warnings.AddRange(types.Where(type => (type.IsDefined(typeof(HostAdapterAttribute), false) || type.IsDefined(typeof(AddInAdapterAttribute), false)) && !connected.Contains(type))
-                .Select(type => type.FullName + " connects to nothing"));
             Found[Path.GetFullPath(pipelineRootFolderPath)] = tokens;
             return warnings.ToArray();
         }
@@ -170,11 +164,6 @@ namespace System.AddIn.Hosting
         public string Name { get; private set; }
 
         public string Description { get; private set; }
-
-        internal IEnumerable<Type> Segments
-        {
-            get { return new[] { _hostAdapter.DeclaringType, _contract, _view, _addInAdapter, _addIn }; }
-        }
 
         internal bool IsFor(Type hostView)
         {
